@@ -1,0 +1,43 @@
+Imports System.Console
+Imports System.Drawing
+Imports System.Drawing.Imaging
+
+Module MyModule
+
+    Sub Main()
+
+        Dim scn() As String = System.Environment.GetCommandLineArgs
+
+        ' Index 0 holds the program path, so 8 means seven user arguments.
+        If System.Environment.GetCommandLineArgs.Length = 8 Then
+            Dim savepath As String = scn(1)
+
+            Dim sx As Integer = Integer.Parse(scn(2))
+            Dim sy As Integer = Integer.Parse(scn(3))
+            Dim width As Integer = Integer.Parse(scn(4))
+            Dim height As Integer = Integer.Parse(scn(5))
+
+            Dim sw As Integer = Integer.Parse(scn(6))
+            Dim sh As Integer = Integer.Parse(scn(7))
+
+            Dim myBmp As New Bitmap(width, height)
+            Dim myGraphics As Graphics = Graphics.FromImage(myBmp)
+
+            myGraphics.CopyFromScreen(New Point(sx, sy), New Point(0, 0), myBmp.Size)
+
+            ' Scales the capture to sw by sh without keeping its aspect ratio.
+            Dim m2 As New Bitmap(myBmp, sw, sh)
+            ' ".jpg" is always appended, so savepath is passed without an extension.
+            m2.Save(savepath & ".jpg", ImageFormat.Jpeg)
+
+            m2.Dispose()
+
+            myGraphics.Dispose()
+            myBmp.Dispose()
+        Else
+            WriteLine("引数 : 保存するパス 取得開始位置 幅 高さ 保存幅 保存高さ")
+        End If
+
+    End Sub
+
+End Module
