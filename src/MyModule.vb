@@ -6,19 +6,19 @@ Module MyModule
 
     Sub Main()
 
-        Dim scn() As String = System.Environment.GetCommandLineArgs
+        Dim args() As String = System.Environment.GetCommandLineArgs
 
         ' Index 0 holds the program path, so 8 means seven user arguments.
         If System.Environment.GetCommandLineArgs.Length = 8 Then
-            Dim savepath As String = scn(1)
+            Dim savepath As String = args(1)
 
-            Dim sx As Integer = Integer.Parse(scn(2))
-            Dim sy As Integer = Integer.Parse(scn(3))
-            Dim width As Integer = Integer.Parse(scn(4))
-            Dim height As Integer = Integer.Parse(scn(5))
+            Dim sx As Integer = Integer.Parse(args(2))
+            Dim sy As Integer = Integer.Parse(args(3))
+            Dim width As Integer = Integer.Parse(args(4))
+            Dim height As Integer = Integer.Parse(args(5))
 
-            Dim sw As Integer = Integer.Parse(scn(6))
-            Dim sh As Integer = Integer.Parse(scn(7))
+            Dim sw As Integer = Integer.Parse(args(6))
+            Dim sh As Integer = Integer.Parse(args(7))
 
             Dim myBmp As New Bitmap(width, height)
             Dim myGraphics As Graphics = Graphics.FromImage(myBmp)
