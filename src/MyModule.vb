@@ -9,7 +9,7 @@ Module MyModule
         Dim args() As String = System.Environment.GetCommandLineArgs
 
         ' Index 0 holds the program path, so 8 means seven user arguments.
-        If System.Environment.GetCommandLineArgs.Length = 8 Then
+        If args.Length = 8 Then
             Dim savepath As String = args(1)
 
             Dim sx As Integer = Integer.Parse(args(2))
