@@ -26,11 +26,11 @@ Module MyModule
             myGraphics.CopyFromScreen(New Point(sx, sy), New Point(0, 0), myBmp.Size)
 
             ' Scales the capture to sw by sh without keeping its aspect ratio.
-            Dim m2 As New Bitmap(myBmp, sw, sh)
+            Dim scaledBmp As New Bitmap(myBmp, sw, sh)
             ' ".jpg" is always appended, so savepath is passed without an extension.
-            m2.Save(savepath & ".jpg", ImageFormat.Jpeg)
+            scaledBmp.Save(savepath & ".jpg", ImageFormat.Jpeg)
 
-            m2.Dispose()
+            scaledBmp.Dispose()
 
             myGraphics.Dispose()
             myBmp.Dispose()
