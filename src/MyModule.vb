@@ -17,16 +17,16 @@ Module MyModule
             Dim width As Integer = Integer.Parse(args(4))
             Dim height As Integer = Integer.Parse(args(5))
 
-            Dim sw As Integer = Integer.Parse(args(6))
-            Dim sh As Integer = Integer.Parse(args(7))
+            Dim saveWidth As Integer = Integer.Parse(args(6))
+            Dim saveHeight As Integer = Integer.Parse(args(7))
 
             Dim myBmp As New Bitmap(width, height)
             Dim myGraphics As Graphics = Graphics.FromImage(myBmp)
 
             myGraphics.CopyFromScreen(New Point(sx, sy), New Point(0, 0), myBmp.Size)
 
-            ' Scales the capture to sw by sh without keeping its aspect ratio.
-            Dim scaledBmp As New Bitmap(myBmp, sw, sh)
+            ' Scales the capture to saveWidth by saveHeight without keeping its aspect ratio.
+            Dim scaledBmp As New Bitmap(myBmp, saveWidth, saveHeight)
             ' ".jpg" is always appended, so savepath is passed without an extension.
             scaledBmp.Save(savepath & ".jpg", ImageFormat.Jpeg)
 
